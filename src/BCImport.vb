@@ -1,0 +1,58 @@
+Public Class BCImport
+    Protected i As Int32 = 0
+    Protected n As Int32 = 0
+    Protected Done As Boolean = False
+    Public map As MapFile
+    Private Sub BCImport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+    End Sub
+
+    Protected reqUser As String
+    Protected reqPass As String
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        reqUser = username.Text
+        reqPass = password.Text
+        username.ReadOnly = True
+        password.ReadOnly = True
+        Button1.Enabled = False
+        ' Cleared so a retry does not end at once on the previous attempt's flag.
+        Done = False
+        i = 0
+        Dim t As New Threading.Thread(AddressOf gogogo)
+
+        t.Start()
+
+        t = New Threading.Thread(AddressOf progress)
+        t.Start()
+        downloadProgress.Visible = False
+        kbDownloaded.Visible = True
+        kbDownloaded.Text = "0 KB downloaded"
+    End Sub
+
+    Public Sub progress()
+        Control.CheckForIllegalCrossThreadCalls = False
+        downloadProgress.Value = 0
+        While Not Done
+            ' Rounds down to whole kilobytes: 1536 bytes shows "1 KB downloaded".
+            kbDownloaded.Text = Int(i / 1024).ToString + " KB downloaded"
+            Refresh()
+            Threading.Thread.Sleep(1000)
+        End While
+        ' Nothing means the import failed; inputs are unlocked for another try.
+        If Not map Is Nothing Then
+            map.Save()
+            Close()
+        Else
+            username.ReadOnly = False
+            password.ReadOnly = False
+            Button1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub gogogo()
+        map = Import.BririBex(reqUser, reqPass, i)
+        ' Set only after map is assigned, so the progress loop sees the result once it stops
+        ' polling.
+        Done = True
+    End Sub
+End Class
