@@ -50,7 +50,7 @@ Public Class BCImport
     End Sub
 
     Private Sub gogogo()
-        map = Import.BririBex(reqUser, reqPass, i)
+        map = Import.EdWebb(reqUser, reqPass, i)
         ' Set only after map is assigned, so the progress loop sees the result once it stops
         ' polling.
         Done = True

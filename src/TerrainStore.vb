@@ -145,13 +145,13 @@ Public Class TerrainStore
             If Not File.Exists(Application.StartupPath + "\images\medium\" + thisNode.SelectSingleNode("image").InnerText) Then
                 MsgBox("File Not Found: " + thisNode.SelectSingleNode("image").InnerText)
             Else
-                Locations(CInt(thisNode.Attributes.GetNamedItem("id").InnerText)) = Image.FromFile(Application.StartupPath + "\images\medium\" + thisNode.SelectSingleNode("image").InnerText, False)
+                Locations(CInt(thisNode.Attributes.GetNamedItem("id").InnerText)) = Image.FromStream(New FileStream(Application.StartupPath + "\images\medium\" + thisNode.SelectSingleNode("image").InnerText, FileMode.Open, FileAccess.Read), False)
             End If
 
             If Not File.Exists(Application.StartupPath + "\images\large\" + thisNode.SelectSingleNode("image").InnerText) Then
                 LargeLocations(CInt(thisNode.Attributes.GetNamedItem("id").InnerText)) = Nothing
             Else
-                LargeLocations(CInt(thisNode.Attributes.GetNamedItem("id").InnerText)) = Image.FromFile(Application.StartupPath + "\images\large\" + thisNode.SelectSingleNode("image").InnerText, False)
+                LargeLocations(CInt(thisNode.Attributes.GetNamedItem("id").InnerText)) = Image.FromStream(New FileStream(Application.StartupPath + "\images\large\" + thisNode.SelectSingleNode("image").InnerText, FileMode.Open, FileAccess.Read), False)
             End If
 
             LocationNames(CInt(thisNode.Attributes.GetNamedItem("id").InnerText)) = thisNode.SelectSingleNode("name").InnerText
@@ -166,11 +166,11 @@ Public Class TerrainStore
 
             ' MEDIUM is only a True constant, so this branch runs when _medium is True.
             Case MEDIUM
-                OtherImages(0) = Image.FromFile(Application.StartupPath + "\images\medium\animal.png", False)
-                OtherImages(1) = Image.FromFile(Application.StartupPath + "\images\medium\plant.png", False)
+                OtherImages(0) = Image.FromStream(New FileStream(Application.StartupPath + "\images\medium\animal.png", FileMode.Open, FileAccess.Read), False)
+                OtherImages(1) = Image.FromStream(New FileStream(Application.StartupPath + "\images\medium\plant.png", FileMode.Open, FileAccess.Read), False)
             Case Else
-                OtherImages(0) = Image.FromFile(Application.StartupPath + "\images\large\creature.png", False)
-                OtherImages(1) = Image.FromFile(Application.StartupPath + "\images\large\plant.png", False)
+                OtherImages(0) = Image.FromStream(New FileStream(Application.StartupPath + "\images\large\creature.png", FileMode.Open, FileAccess.Read), False)
+                OtherImages(1) = Image.FromStream(New FileStream(Application.StartupPath + "\images\large\plant.png", FileMode.Open, FileAccess.Read), False)
         End Select
 
     End Sub
