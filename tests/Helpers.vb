@@ -1,0 +1,54 @@
+''' <summary>
+''' What the tests share: the map file in the test exe's own startup folder, and a timer that
+''' answers the program's message boxes, which would otherwise wait for a user.
+''' </summary>
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Module Helpers
+    Public ReadOnly MapPath As String = Path.Combine(Application.StartupPath, "map", "map.mimap")
+
+    ''' <summary>Saves a map holding the given squares as map\map.mimap, or deletes it.</summary>
+    Public Sub PutMap(ParamArray squares As Tuple(Of Integer, Integer, Square)())
+        Directory.CreateDirectory(Path.GetDirectoryName(MapPath))
+        File.Delete(MapPath)
+        If squares Is Nothing OrElse squares.Length = 0 Then Return
+        Dim cells(329, 329) As Square
+        For Each s In squares
+            cells(s.Item1, s.Item2) = s.Item3
+        Next
+        Call New MapFile With {.MapArray = cells}.Save()
+    End Sub
+
+    ''' <summary>Runs the action, closing each message box it shows; returns their texts.</summary>
+    Public Function AnsweringMessages(action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.GetType().Name = "MessageBoxForm" Then
+                                       ' Mono's message box draws its text itself: it is read from the form's string fields.
+                                       texts.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) x.GetValue(f))))
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+        End Try
+        Return texts
+    End Function
+
+    ''' <summary>App made and shown as My.Application makes its main form.</summary>
+    Public Function StartApp() As (App As App, Messages As List(Of String))
+        Dim main As App = Nothing
+        Dim messages = AnsweringMessages(Sub()
+                                             main = New App
+                                             main.Show()
+                                             Application.DoEvents()
+                                         End Sub)
+        Return (main, messages)
+    End Function
+End Module
