@@ -565,7 +565,32 @@ Public Class App
         SF.AddExtension = True
         SF.DefaultExt = "xml"
         SF.Filter = "XML Document|*.xml"
-        SF.ShowDialog()
+        If SF.ShowDialog() <> DialogResult.OK Then
+            Exit Sub
+        End If
+
+        ' One square element for each square that holds something, with its array position and
+        ' the values of the Square.
+        Dim doc As New Xml.XmlDocument
+        Dim root As Xml.XmlElement = doc.CreateElement("map")
+        For x = 0 To mapData.Width - 1
+            For y = 0 To mapData.Height - 1
+                Dim s As Square = mapData.MapArray(x, y)
+                If s IsNot Nothing AndAlso s.toByteArray().Any(Function(b) b > 0) Then
+                    Dim node As Xml.XmlElement = doc.CreateElement("square")
+                    node.SetAttribute("x", x.ToString)
+                    node.SetAttribute("y", y.ToString)
+                    For Each item As String In {"terrain", "location1", "location2", "location3", "plant1", "plant2", "plant3", "creature1", "creature2", "creature3"}
+                        node.AppendChild(doc.CreateElement(item)).InnerText = CallByName(s, item, CallType.Get).ToString
+                    Next
+                    root.AppendChild(node)
+                End If
+            Next
+        Next
+
+        doc.AppendChild(doc.CreateXmlDeclaration("1.0", "ISO-8859-1", Nothing))
+        doc.AppendChild(root)
+        doc.Save(SF.FileName)
     End Sub
 
     Private Sub FromKLNFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FromKLNFileToolStripMenuItem.Click
