@@ -26,7 +26,7 @@ Class Import
 
         If Not resp Is Nothing Then
 
-            Dim fs As New FileStream("c:\badcompanymap2.txt", FileMode.Create, FileAccess.Write)
+            Dim fs As New FileStream(Path.Combine(Path.GetTempPath(), "badcompanymap2.txt"), FileMode.Create, FileAccess.Write)
             Dim fswriter As New StreamWriter(fs)
             Dim f As New StreamReader(resp.GetResponseStream())
 

@@ -1,0 +1,55 @@
+' STAND-IN for the game's map server, which cannot be had here. It is not the real server: a small
+' HTTP server on 127.0.0.1 that answers GET /Fort/MapReader.php with the lines of a map text file,
+' for the one user name and password given on its command line, and with 401 and a Basic challenge
+' when the credentials are missing or wrong. MIMAP reaches it through http_proxy (see README.md).
+' Usage: mono MapServer.exe PORT USER PASSWORD MAPFILE [DELAY]
+' DELAY, in milliseconds, is waited after each 1 KB of the reply, as a slow line would.
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+
+Module MapServer
+    Sub Main(args As String())
+        Dim listener As New TcpListener(IPAddress.Loopback, Integer.Parse(args(0)))
+        Dim expected As String = "Basic " & Convert.ToBase64String(Encoding.UTF8.GetBytes(args(1) & ":" & args(2)))
+        listener.Start()
+        Console.WriteLine("Map server stand-in on 127.0.0.1:" & args(0))
+        Do
+            Using client As TcpClient = listener.AcceptTcpClient(), stream As NetworkStream = client.GetStream()
+                Dim reader As New StreamReader(stream, Encoding.ASCII)
+                Dim request As String() = (If(reader.ReadLine(), "") & "  ").Split(" "c)
+                Dim authorization As String = Nothing
+                Dim header As String = reader.ReadLine()
+                While Not String.IsNullOrEmpty(header)
+                    If header.StartsWith("Authorization:", StringComparison.OrdinalIgnoreCase) Then authorization = header.Substring(14).Trim()
+                    header = reader.ReadLine()
+                End While
+
+                ' Through a proxy the target is an absolute URI; asked directly it is a path.
+                Dim target As String = request(1)
+                Dim path As String = If(Uri.IsWellFormedUriString(target, UriKind.Absolute), New Uri(target).AbsolutePath, target.Split("?"c)(0))
+                Dim status As String = "200 OK"
+                Dim extra As String = ""
+                Dim body As String = ""
+                If request(0) <> "GET" OrElse path <> "/Fort/MapReader.php" Then
+                    status = "404 Not Found"
+                ElseIf authorization <> expected Then
+                    status = "401 Unauthorized"
+                    extra = "WWW-Authenticate: Basic realm=""Fort""" & vbCrLf
+                Else
+                    body = File.ReadAllText(args(3))
+                End If
+                Console.WriteLine(request(0) & " " & target & " -> " & status)
+
+                Dim content As Byte() = Encoding.GetEncoding("ISO-8859-1").GetBytes(body)
+                Dim head As Byte() = Encoding.ASCII.GetBytes("HTTP/1.1 " & status & vbCrLf & extra & "Content-Type: text/html" & vbCrLf & "Content-Length: " & content.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                stream.Write(head, 0, head.Length)
+                For offset As Integer = 0 To content.Length - 1 Step 1024
+                    stream.Write(content, offset, Math.Min(1024, content.Length - offset))
+                    If args.Length > 4 Then Threading.Thread.Sleep(Integer.Parse(args(4)))
+                Next
+            End Using
+        Loop
+    End Sub
+End Module
