@@ -155,12 +155,13 @@ Public Class App
 
         Pausescrolling = True
         ' The scrollbar grows downward but map Y grows upward, so the value is flipped: with
-        ' Maximum 329, Y 100 and LargeChange 17 the bar sits at 212. Pausescrolling stops the
-        ' ValueChanged handler from writing Y back to the viewer halfway through this update.
-        VScrollBar1.Value = VScrollBar1.Maximum - (MapViewer2.Y + VScrollBar1.LargeChange)
+        ' Maximum 329, Y 100 and LargeChange 17 the bar sits at 213, which scrollMe reads back as
+        ' Y 100. Pausescrolling stops the ValueChanged handler from writing Y back to the viewer
+        ' halfway through this update.
+        VScrollBar1.Value = VScrollBar1.Maximum + 1 - (MapViewer2.Y + VScrollBar1.LargeChange)
         Pausescrolling = False
 
-        HScrollBar1.Value = MapViewer2.X - HScrollBar1.LargeChange
+        HScrollBar1.Value = MapViewer2.X
 
         ' Keeps the last visible column inside the scroll range when the viewer is near the right
         ' edge.
@@ -498,8 +499,10 @@ Public Class App
     End Sub
 
     Private Sub setSquareSize(ByVal size As squaresize)
-        ' Set before the scrollbars are reset, so the reset below reads the new viewer state.
+        ' Set, and the viewer's square counts refreshed, before the scrollbars are reset, so the
+        ' reset and the overview's box below read the new viewer state.
         MapViewer2.SquareSize = size
+        MapViewer2.refreshMe()
         Select Case size
             Case squaresize.Small
                 SmallToolStripMenuItem1.Checked = True
@@ -552,7 +555,6 @@ Public Class App
         resetScrollBars()
         scrollMe()
         MapViewer2.Invalidate()
-        MapViewer2.refreshMe()
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click

@@ -88,10 +88,10 @@ Public Class MapViewer
 
     ''' <summary>
     ''' At 650 by 625 pixels and SquareSize 25 there are 26 squares across and 25 down. CInt rounds
-    ''' 12.5 to 12, so _X becomes x + 13 and _Y becomes y - 12.
+    ''' 12.5 to 12, so _X becomes x - 13 and _Y becomes y - 12.
     ''' </summary>
     Public Sub centreOn(ByVal x As Integer, ByVal y As Integer)
-        _X = x + CInt(squaresOnScreenX / 2)
+        _X = x - CInt(squaresOnScreenX / 2)
         _Y = y - CInt(squaresOnScreenY / 2)
         refreshMe()
     End Sub
