@@ -31,22 +31,28 @@ Public Class BCImport
 
     Public Sub progress()
         Control.CheckForIllegalCrossThreadCalls = False
-        downloadProgress.Value = 0
+        ' Mono's controls fail or hang when changed from this thread, so each change of the form
+        ' is handed to the form's own thread through Invoke.
+        Invoke(New MethodInvoker(Sub() downloadProgress.Value = 0))
         While Not Done
             ' Rounds down to whole kilobytes: 1536 bytes shows "1 KB downloaded".
-            kbDownloaded.Text = Int(i / 1024).ToString + " KB downloaded"
-            Refresh()
+            Invoke(New MethodInvoker(Sub()
+                                         kbDownloaded.Text = Int(i / 1024).ToString + " KB downloaded"
+                                         Refresh()
+                                     End Sub))
             Threading.Thread.Sleep(1000)
         End While
         ' Nothing means the import failed; inputs are unlocked for another try.
-        If Not map Is Nothing Then
-            map.Save()
-            Close()
-        Else
-            username.ReadOnly = False
-            password.ReadOnly = False
-            Button1.Enabled = True
-        End If
+        Invoke(New MethodInvoker(Sub()
+                                     If Not map Is Nothing Then
+                                         map.Save()
+                                         Close()
+                                     Else
+                                         username.ReadOnly = False
+                                         password.ReadOnly = False
+                                         Button1.Enabled = True
+                                     End If
+                                 End Sub))
     End Sub
 
     Private Sub gogogo()
