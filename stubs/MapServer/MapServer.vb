@@ -12,13 +12,22 @@ Imports System.Text
 Module MapServer
     Sub Main(args As String())
         Dim listener As New TcpListener(IPAddress.Loopback, Integer.Parse(args(0)))
-        Dim expected As String = "Basic " & Convert.ToBase64String(Encoding.UTF8.GetBytes(args(1) & ":" & args(2)))
         listener.Start()
         Console.WriteLine("Map server stand-in on 127.0.0.1:" & args(0))
         Do
-            Using client As TcpClient = listener.AcceptTcpClient(), stream As NetworkStream = client.GetStream()
-                Dim reader As New StreamReader(stream, Encoding.ASCII)
-                Dim request As String() = (If(reader.ReadLine(), "") & "  ").Split(" "c)
+            Dim client As TcpClient = listener.AcceptTcpClient()
+            Call New Threading.Thread(Sub() Serve(client, args)) With {.IsBackground = True}.Start()
+        Loop
+    End Sub
+
+    ''' <summary>Answers the requests of one connection, which the client may keep open.</summary>
+    Private Sub Serve(client As TcpClient, args As String())
+        Dim expected As String = "Basic " & Convert.ToBase64String(Encoding.UTF8.GetBytes(args(1) & ":" & args(2)))
+        Using connection As TcpClient = client, stream As NetworkStream = client.GetStream()
+            Dim reader As New StreamReader(stream, Encoding.ASCII)
+            Dim line As String = reader.ReadLine()
+            While line IsNot Nothing
+                Dim request As String() = (line & "  ").Split(" "c)
                 Dim authorization As String = Nothing
                 Dim header As String = reader.ReadLine()
                 While Not String.IsNullOrEmpty(header)
@@ -43,13 +52,14 @@ Module MapServer
                 Console.WriteLine(request(0) & " " & target & " -> " & status)
 
                 Dim content As Byte() = Encoding.GetEncoding("ISO-8859-1").GetBytes(body)
-                Dim head As Byte() = Encoding.ASCII.GetBytes("HTTP/1.1 " & status & vbCrLf & extra & "Content-Type: text/html" & vbCrLf & "Content-Length: " & content.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                Dim head As Byte() = Encoding.ASCII.GetBytes("HTTP/1.1 " & status & vbCrLf & extra & "Content-Type: text/html" & vbCrLf & "Content-Length: " & content.Length & vbCrLf & vbCrLf)
                 stream.Write(head, 0, head.Length)
                 For offset As Integer = 0 To content.Length - 1 Step 1024
                     stream.Write(content, offset, Math.Min(1024, content.Length - offset))
                     If args.Length > 4 Then Threading.Thread.Sleep(Integer.Parse(args(4)))
                 Next
-            End Using
-        Loop
+                line = reader.ReadLine()
+            End While
+        End Using
     End Sub
 End Module
