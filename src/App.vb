@@ -183,6 +183,16 @@ Public Class App
         If MapViewer2.mapData IsNot Nothing Then
             If Overview1 IsNot Nothing Then
                 If Pausescrolling = False Then
+                    If Not MapViewer2 Is Nothing AndAlso Not MapViewer2.mapData Is Nothing Then
+                        ' This is the inverse of the flip in resetScrollBars: the top of the bar
+                        ' shows the highest rows of the map.
+                        MapViewer2.Y = MapViewer2.mapData.Height - VScrollBar1.Value - VScrollBar1.LargeChange
+                    End If
+
+                    If Not MapViewer2 Is Nothing AndAlso Not MapViewer2.mapData Is Nothing Then
+                        MapViewer2.X = HScrollBar1.Value
+                    End If
+
                     divisorX = MapViewer2.mapData.Width / Overview1.Width
                     divisorY = MapViewer2.mapData.Height / Overview1.Height
                     ' In VB, / is floating-point division, so this is HorizontalSquares + 1
@@ -196,16 +206,6 @@ Public Class App
                     ' from its bottom edge.
                     Overview1.CentrePointy = (Overview1.Height) - CInt(MapViewer2.Y / divisorY)
                     Overview1.reDraw()
-
-                    If Not MapViewer2 Is Nothing AndAlso Not MapViewer2.mapData Is Nothing Then
-                        ' This is the inverse of the flip in resetScrollBars: the top of the bar
-                        ' shows the highest rows of the map.
-                        MapViewer2.Y = MapViewer2.mapData.Height - VScrollBar1.Value - VScrollBar1.LargeChange
-                    End If
-
-                    If Not MapViewer2 Is Nothing AndAlso Not MapViewer2.mapData Is Nothing Then
-                        MapViewer2.X = HScrollBar1.Value
-                    End If
                 End If
             End If
         End If
