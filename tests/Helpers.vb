@@ -24,6 +24,8 @@ Module Helpers
     ''' kept; a file dialog is given fileName and confirmed, or cancelled when fileName is Nothing.
     ''' </summary>
     Public Function Answering(action As Action, Optional fileName As String = Nothing) As List(Of String)
+        ' Mono's dialogs fall back on the Desktop folder when the remembered one is gone, and refuse typed paths while it is missing.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         Dim texts As New List(Of String)
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
