@@ -46,5 +46,13 @@ Public Class ImportExportTests
         Assert.Equal(full.toByteArray(), loaded.MapArray(0, 329).toByteArray())
         Assert.Equal(1, loaded.MapArray(329, 0).terrain)
         Assert.Equal(New Square().toByteArray(), loaded.MapArray(5, 5).toByteArray())
+
+        ' A map of another size comes back with its own size.
+        Dim small(2, 1) As Square
+        small(2, 1) = full
+        Call New MapFile With {.MapArray = small}.Save()
+        loaded.Load()
+        Assert.Equal({3, 2}, {loaded.Width, loaded.Height})
+        Assert.Equal(full.toByteArray(), loaded.MapArray(2, 1).toByteArray())
     End Sub
 End Class
