@@ -20,19 +20,20 @@ Public Class overview
         Dim myImage, miniMapCache As Bitmap
         Dim i, j As Integer
         Dim usingImageBounds As Boolean = False
-        ' One pixel per map square. Terrain squares go to row Height - j so a larger y sits
+        ' One pixel per map square. Every square goes to row Height - 1 - j so a larger y sits
         ' higher, as in MapViewer.
+        If miniBitMap IsNot Nothing Then miniBitMap.Dispose()
         miniBitMap = New Bitmap(_mapData.Width, _mapData.Height)
         For i = 0 To _mapData.Width - 1
             For j = 0 To _mapData.Height - 1
                 If _mapData._mapArray(i, j) Is Nothing Then
-                    miniBitMap.SetPixel(i, j, Color.White)
+                    miniBitMap.SetPixel(i, _mapData.Height - 1 - j, Color.White)
                 ElseIf _mapData.MapArray(i, j).terrain = 0 Then
-                    miniBitMap.SetPixel(i, j, Color.White)
+                    miniBitMap.SetPixel(i, _mapData.Height - 1 - j, Color.White)
                 ElseIf usingImageBounds Then
-                    miniBitMap.SetPixel(i, _mapData.Height - j, getTerrainColour(_mapData._mapArray(i, j).terrain))
+                    miniBitMap.SetPixel(i, _mapData.Height - 1 - j, getTerrainColour(_mapData._mapArray(i, j).terrain))
                 Else
-                    miniBitMap.SetPixel(i, _mapData.Height - j, Color.DarkGreen)
+                    miniBitMap.SetPixel(i, _mapData.Height - 1 - j, Color.DarkGreen)
                 End If
             Next
         Next
@@ -43,7 +44,10 @@ Public Class overview
         miniMapCache = New Bitmap(188, 188)
         Dim g As Graphics = Graphics.FromImage(miniMapCache)
         g.DrawImage(myImage, 0, 0, miniMapCache.Width, miniMapCache.Height)
+        g.Dispose()
+        myImage.Dispose()
         BackColor = System.Drawing.Color.White
+        If miniMap IsNot Nothing Then miniMap.Dispose()
         miniMap = miniMapCache
     End Sub
 
@@ -87,7 +91,7 @@ Public Class overview
 
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(pe)
-        Dim ap As New Pen(Color.Red, 1)
+        Dim ap As Pen = Pens.Red
         ' The box is drawn after the map so it stays on top, and it is drawn even with no map
         ' loaded. CentrePointy is its bottom edge, since the top sits BoxHeight above it.
         If Not miniMap Is Nothing Then pe.Graphics.DrawImage(miniMap, 0, 0, Width, Height)

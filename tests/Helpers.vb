@@ -62,6 +62,15 @@ Module Helpers
         Return found
     End Function
 
+    ''' <summary>What the control's own OnPaint draws, on a bitmap of the control's size.</summary>
+    Public Function Painted(c As Control) As Bitmap
+        Dim image As New Bitmap(c.Width, c.Height)
+        Using g = Graphics.FromImage(image)
+            GetType(Control).GetMethod("OnPaint", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New PaintEventArgs(g, c.ClientRectangle)})
+        End Using
+        Return image
+    End Function
+
     ''' <summary>App made and shown as My.Application makes its main form.</summary>
     Public Function StartApp() As (App As App, Messages As List(Of String))
         Dim main As App = Nothing
