@@ -82,8 +82,9 @@ Public Class App
 
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
         MyBase.OnResize(e)
-        ' The left panel is pinned to 200 pixels on every resize of the form.
-        SplitContainer1.SplitterDistance = 200
+        ' The left panel is pinned on every resize of the form: to 200 pixels, or to 0 while the
+        ' toolbar has it hidden.
+        SplitContainer1.SplitterDistance = If(ToolStripButton2.Checked, 200, 0)
     End Sub
 
     Private Sub LoadMiniMap()
@@ -157,20 +158,22 @@ Public Class App
         ' The scrollbar grows downward but map Y grows upward, so the value is flipped: with
         ' Maximum 329, Y 100 and LargeChange 17 the bar sits at 213, which scrollMe reads back as
         ' Y 100. Pausescrolling stops the ValueChanged handler from writing Y back to the viewer
-        ' halfway through this update.
-        VScrollBar1.Value = VScrollBar1.Maximum + 1 - (MapViewer2.Y + VScrollBar1.LargeChange)
+        ' halfway through this update. Each value here is kept at or above its bar's Minimum, which
+        ' a view grown at the top of the map, centred near its left edge, or wider than the map
+        ' would pass.
+        VScrollBar1.Value = Math.Max(VScrollBar1.Minimum, VScrollBar1.Maximum + 1 - (MapViewer2.Y + VScrollBar1.LargeChange))
         Pausescrolling = False
 
-        HScrollBar1.Value = MapViewer2.X
+        HScrollBar1.Value = Math.Max(HScrollBar1.Minimum, MapViewer2.X)
 
         ' Keeps the last visible column inside the scroll range when the viewer is near the right
         ' edge.
         If HScrollBar1.Value + MapViewer2.squaresOnScreenX > HScrollBar1.Maximum Then
-            HScrollBar1.Value = HScrollBar1.Maximum - MapViewer2.squaresOnScreenX
+            HScrollBar1.Value = Math.Max(HScrollBar1.Minimum, HScrollBar1.Maximum - MapViewer2.squaresOnScreenX)
         End If
 
         If VScrollBar1.Value + MapViewer2.squaresOnScreenY > VScrollBar1.Maximum Then
-            VScrollBar1.Value = VScrollBar1.Maximum - MapViewer2.squaresOnScreenY
+            VScrollBar1.Value = Math.Max(VScrollBar1.Minimum, VScrollBar1.Maximum - MapViewer2.squaresOnScreenY)
         End If
 
     End Sub

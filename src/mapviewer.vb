@@ -127,7 +127,7 @@ Public Class MapViewer
 
             ' Away from the right edge H + 2 columns are drawn, and near it H - 1. With H 24 and
             ' _X 174 on a 300-wide map, xmax is 199 (26 columns). On a 190-wide map, 198 exceeds
-            ' 188, so xmax is 196 (23 columns).
+            ' 188, so xmax is 196, which the limit below brings back to the last column, 189.
             If _X + HorizontalSquares > mapData.Width - 2 Then
                 xmax = _X + HorizontalSquares - 2
             Else
@@ -139,8 +139,11 @@ Public Class MapViewer
             Else
                 ymax = _Y + VerticalSquares + 1
             End If
-            ' Any exception inside the loops, such as an index past the map array, ends drawing of
-            ' the remaining squares without an error. The labels below are still drawn.
+            ' Near the map's edge the rules above can pass its last column or row, so both stop there.
+            xmax = Math.Min(xmax, mapData.Width - 1)
+            ymax = Math.Min(ymax, mapData.Height - 1)
+            ' Any exception inside the loops ends drawing of the remaining squares without an
+            ' error. The labels below are still drawn.
             Try
                 For yy = _Y To ymax
                     For xx = _X To xmax
@@ -173,7 +176,8 @@ Public Class MapViewer
                                         Else
                                             myTerrainStore.SetTerrain(myImage, mapData.MapArray(xx, yy).terrain)
                                         End If
-                                        pe.Graphics.DrawImage(myImage, drawX, drawY, SquareSize, SquareSize)
+                                        ' A location with no image, as for location1 0, leaves the square bare.
+                                        If Not myImage Is Nothing Then pe.Graphics.DrawImage(myImage, drawX, drawY, SquareSize, SquareSize)
 
                                     ' At 75 pixels the terrain is the base, with plant, creature
                                     ' and location icons drawn over it at fixed offsets inside the
@@ -232,7 +236,7 @@ Public Class MapViewer
             ' White strips across the top and down the right edge cover the squares there so the
             ' labels stay readable.
             pe.Graphics.FillRectangle(Brushes.White, 0, 0, Width, 25)
-            pe.Graphics.FillRectangle(Brushes.White, Width - 25, 0, SquareSize, Height)
+            pe.Graphics.FillRectangle(Brushes.White, Width - SquareSize, 0, SquareSize, Height)
 
             Dim myFont As New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel)
             Dim i As Integer
@@ -243,6 +247,7 @@ Public Class MapViewer
             For i = 0 To HorizontalSquares
                 pe.Graphics.DrawString(_X + i - xoffset, myFont, Brushes.Black, (i * (SquareSize)) + 5, 0)
             Next
+            myFont.Dispose()
         End If
     End Sub
 
@@ -290,7 +295,7 @@ Public Class MapViewer
         ' them.
         Invalidate()
         'fire both this and the owner?
-        RaiseEvent squareChanged(Me, New squareChangedEventArgs(clickX, clickY))
+        RaiseEvent squareChanged(Me, New squareChangedEventArgs(clickX, clickY, xoffset, yOffset))
     End Sub
 
     Public Event squareChanged(ByVal s As Object, ByVal e As squareChangedEventArgs)
@@ -314,10 +319,10 @@ End Class
 Public Class squareChangedEventArgs
     Inherits EventArgs
     Public X, Y, xOffset, yOffset As Integer
-    Public Sub New(ByVal xcoord As Integer, ByVal ycoord As Integer)
+    Public Sub New(ByVal xcoord As Integer, ByVal ycoord As Integer, ByVal xcoordOffset As Integer, ByVal ycoordOffset As Integer)
         X = xcoord
         Y = ycoord
-        xOffset = xOffset
-        yOffset = yOffset
+        xOffset = xcoordOffset
+        yOffset = ycoordOffset
     End Sub
 End Class

@@ -8,6 +8,7 @@ Public Class ViewerTests
     Public Sub New()
         PutMap(Tuple.Create(184, 194, New Square(7) With {.creature1 = 300, .plant1 = 12, .location1 = 4}),
                Tuple.Create(185, 194, New Square(3)),
+               Tuple.Create(179, 189, New Square(2) With {.location2 = 1}),
                Tuple.Create(120, 240, New Square(1)))
         main = StartApp().App
     End Sub
@@ -33,13 +34,32 @@ Public Class ViewerTests
         Return x >= v.X AndAlso x < v.X + v.HorizontalSquares AndAlso y >= v.Y AndAlso y < v.Y + v.VerticalSquares
     End Function
 
+    ''' <summary>Where the viewer's OnPaint puts the top left corner of map square (x, y).</summary>
+    Private Function Corner(x As Integer, y As Integer) As Point
+        Dim v = main.MapViewer2
+        Return New Point((x - v.X) * v.SquareSize, v.Height - (y - v.Y) * v.SquareSize)
+    End Function
+
     <Fact>
     Public Sub SquareSizeFromMenuAndToolbar()
+        ' At Medium every square in view gets its outline, past one whose only feature is its
+        ' second.
+        Dim rowAbove = Corner(184, 191)
+        Assert.Equal(Color.Black.ToArgb(), Painted(main.MapViewer2).GetPixel(rowAbove.X, rowAbove.Y + 12).ToArgb())
+
         Dim mediumBox = main.Overview1.BoxWidth
         main.ViewSquareSizeSmall.PerformClick()
         Assert.Equal(5, main.MapViewer2.SquareSize)
         Assert.Equal({True, True, False, False}, {main.ViewSquareSizeSmall.Checked, main.SmallToolStripMenuItem1.Checked, main.ViewSquareSizeMedium.Checked, main.MediumToolStripMenuItem1.Checked})
         Assert.True(main.Overview1.BoxWidth > mediumBox)
+
+        ' A window wide enough to show more columns than the map has: the view starts at column 0
+        ' and the rows above the first are drawn too, in their terrain colours.
+        main.Width = 2000
+        Assert.True(main.MapViewer2.squaresOnScreenX > 330)
+        Assert.Equal({0, 0}, {main.HScrollBar1.Value, main.MapViewer2.X})
+        Dim jungle = Corner(184, 194)
+        Assert.Equal(Color.Olive.ToArgb(), Painted(main.MapViewer2).GetPixel(jungle.X + 2, jungle.Y + 2).ToArgb())
 
         main.LargeToolStripMenuItem1.PerformClick()
         Assert.Equal(75, main.MapViewer2.SquareSize)
@@ -57,6 +77,12 @@ Public Class ViewerTests
         main.VScrollBar1.Value = 50
         Assert.Equal(100, main.MapViewer2.X)
         Assert.Equal(330 - 50 - main.VScrollBar1.LargeChange, main.MapViewer2.Y)
+
+        ' At the top of the map a taller window keeps the top row in view.
+        main.VScrollBar1.Value = 0
+        main.Height += 100
+        Assert.Equal(0, main.VScrollBar1.Value)
+        Assert.Equal(330 - main.VScrollBar1.LargeChange, main.MapViewer2.Y)
     End Sub
 
     <Fact>
