@@ -212,102 +212,105 @@ Class Import
         Dim ypos As Integer
         Dim xpos As Integer
 
-        While Not f.EndOfStream
-            currentLine = f.ReadLine()
-            If currentLine.Length > 1 Then
-                If currentLine.Substring(0, 1) = "[" Then
-                    currentLocationString = currentLine.Substring(1, currentLine.Length - 2)
-                    xpos = Int32.Parse(Split(currentLocationString, ",")(1).Trim)
-                    ypos = Int32.Parse(Split(currentLocationString, ",")(0).Trim)
+        ' Closes the reader and its file, also when a line fails to parse.
+        Using f
+            While Not f.EndOfStream
+                currentLine = f.ReadLine()
+                If currentLine.Length > 1 Then
+                    If currentLine.Substring(0, 1) = "[" Then
+                        currentLocationString = currentLine.Substring(1, currentLine.Length - 2)
+                        xpos = Int32.Parse(Split(currentLocationString, ",")(1).Trim)
+                        ypos = Int32.Parse(Split(currentLocationString, ",")(0).Trim)
 
-                    currentLine = f.ReadLine()
-                    bits = currentLine.Split(CType("|", Char))
-                    For Each terrainString As String In bits
-                        currentSquare = New Square
-                        moreBits = terrainString.Split(CType(",", Char))
-                        For Each individualString As String In moreBits
-                            If individualString.Length > 0 Then
-                                If individualString.Substring(0, 1) = "P" Then
-                                    'A plant
-                                    pSpecies = terrains.getPlantNumber(cleanPlant(individualString.Substring(1, individualString.Length - 1)))
-                                    If pSpecies = 0 Then
-                                        MessageBox.Show("Plant: """ & individualString.Substring(1, individualString.Length - 1) & """ is unknown. It has been ignored.")
+                        currentLine = f.ReadLine()
+                        bits = currentLine.Split(CType("|", Char))
+                        For Each terrainString As String In bits
+                            currentSquare = New Square
+                            moreBits = terrainString.Split(CType(",", Char))
+                            For Each individualString As String In moreBits
+                                If individualString.Length > 0 Then
+                                    If individualString.Substring(0, 1) = "P" Then
+                                        'A plant
+                                        pSpecies = terrains.getPlantNumber(cleanPlant(individualString.Substring(1, individualString.Length - 1)))
+                                        If pSpecies = 0 Then
+                                            MessageBox.Show("Plant: """ & individualString.Substring(1, individualString.Length - 1) & """ is unknown. It has been ignored.")
+                                        Else
+                                            If currentSquare.plant1 = 0 Then
+                                                currentSquare.plant1 = pSpecies
+                                            ElseIf currentSquare.plant2 = 0 Then
+                                                currentSquare.plant2 = pSpecies
+                                            ElseIf currentSquare.plant3 = 0 Then
+                                                currentSquare.plant3 = pSpecies
+                                            End If
+                                        End If
+                                    ElseIf individualString.Substring(0, 1) = "C" AndAlso individualString.Substring(1, 1) <> "r" Then
+                                        'A Creature
+                                        cSpecies = Short.Parse(individualString.Substring(1, individualString.Length - 1))
+                                        If currentSquare.creature1 = 0 Then
+                                            currentSquare.creature1 = cSpecies
+                                        ElseIf currentSquare.creature2 = 0 Then
+                                            currentSquare.creature2 = cSpecies
+                                        ElseIf currentSquare.creature3 = 0 Then
+                                            currentSquare.creature3 = cSpecies
+                                        End If
+                                    ElseIf individualString.Substring(0, 1) = "F" Then
+                                        'A Location
+                                        lSpecies = terrains.getLocationNumber(cleanLocation(individualString.Substring(1, individualString.Length - 1)))
+                                        If lSpecies = 0 Then
+                                            MessageBox.Show("Feature: """ & individualString.Substring(1, individualString.Length - 1) & """ is unknown. It has been ignored.")
+                                        Else
+                                            If currentSquare.location1 = 0 Then
+                                                currentSquare.location1 = lSpecies
+                                            ElseIf currentSquare.location2 = 0 Then
+                                                currentSquare.location2 = lSpecies
+                                            ElseIf currentSquare.location3 = 0 Then
+                                                currentSquare.location3 = lSpecies
+                                            End If
+                                        End If
+                                    ElseIf individualString.Substring(0, 1) = "T" Then
+                                        'A Trail
+                                        If currentSquare.location1 <> trail AndAlso currentSquare.location2 <> trail AndAlso currentSquare.location3 <> trail Then
+                                            If currentSquare.location1 = 0 Then
+                                                currentSquare.location1 = trail
+                                            ElseIf currentSquare.location2 = 0 Then
+                                                currentSquare.location2 = trail
+                                            ElseIf currentSquare.location3 = 0 Then
+                                                currentSquare.location3 = trail
+                                            End If
+                                        End If
                                     Else
-                                        If currentSquare.plant1 = 0 Then
-                                            currentSquare.plant1 = pSpecies
-                                        ElseIf currentSquare.plant2 = 0 Then
-                                            currentSquare.plant2 = pSpecies
-                                        ElseIf currentSquare.plant3 = 0 Then
-                                            currentSquare.plant3 = pSpecies
-                                        End If
+                                        'Its currentTerrainString
+                                        currentTerrainString = individualString.Substring(0, 2)
+                                        Select Case currentTerrainString
+                                            Case "Se"
+                                                currentSquare.terrain = 1
+                                            Case "Sw"
+                                                currentSquare.terrain = 2
+                                            Case "Sa"
+                                                currentSquare.terrain = 3
+                                            Case "St"
+                                                currentSquare.terrain = 4
+                                            Case "Hh"
+                                                currentSquare.terrain = 5
+                                            Case "Lh"
+                                                currentSquare.terrain = 6
+                                            Case "Ju"
+                                                currentSquare.terrain = 7
+                                            Case "Hj"
+                                                currentSquare.terrain = 8
+                                            Case "Cr"
+                                                currentSquare.terrain = 9
+                                        End Select
                                     End If
-                                ElseIf individualString.Substring(0, 1) = "C" AndAlso individualString.Substring(1, 1) <> "r" Then
-                                    'A Creature
-                                    cSpecies = Short.Parse(individualString.Substring(1, individualString.Length - 1))
-                                    If currentSquare.creature1 = 0 Then
-                                        currentSquare.creature1 = cSpecies
-                                    ElseIf currentSquare.creature2 = 0 Then
-                                        currentSquare.creature2 = cSpecies
-                                    ElseIf currentSquare.creature3 = 0 Then
-                                        currentSquare.creature3 = cSpecies
-                                    End If
-                                ElseIf individualString.Substring(0, 1) = "F" Then
-                                    'A Location
-                                    lSpecies = terrains.getLocationNumber(cleanLocation(individualString.Substring(1, individualString.Length - 1)))
-                                    If lSpecies = 0 Then
-                                        MessageBox.Show("Feature: """ & individualString.Substring(1, individualString.Length - 1) & """ is unknown. It has been ignored.")
-                                    Else
-                                        If currentSquare.location1 = 0 Then
-                                            currentSquare.location1 = lSpecies
-                                        ElseIf currentSquare.location2 = 0 Then
-                                            currentSquare.location2 = lSpecies
-                                        ElseIf currentSquare.location3 = 0 Then
-                                            currentSquare.location3 = lSpecies
-                                        End If
-                                    End If
-                                ElseIf individualString.Substring(0, 1) = "T" Then
-                                    'A Trail
-                                    If currentSquare.location1 <> trail AndAlso currentSquare.location2 <> trail AndAlso currentSquare.location3 <> trail Then
-                                        If currentSquare.location1 = 0 Then
-                                            currentSquare.location1 = trail
-                                        ElseIf currentSquare.location2 = 0 Then
-                                            currentSquare.location2 = trail
-                                        ElseIf currentSquare.location3 = 0 Then
-                                            currentSquare.location3 = trail
-                                        End If
-                                    End If
-                                Else
-                                    'Its currentTerrainString
-                                    currentTerrainString = individualString.Substring(0, 2)
-                                    Select Case currentTerrainString
-                                        Case "Se"
-                                            currentSquare.terrain = 1
-                                        Case "Sw"
-                                            currentSquare.terrain = 2
-                                        Case "Sa"
-                                            currentSquare.terrain = 3
-                                        Case "St"
-                                            currentSquare.terrain = 4
-                                        Case "Hh"
-                                            currentSquare.terrain = 5
-                                        Case "Lh"
-                                            currentSquare.terrain = 6
-                                        Case "Ju"
-                                            currentSquare.terrain = 7
-                                        Case "Hj"
-                                            currentSquare.terrain = 8
-                                        Case "Cr"
-                                            currentSquare.terrain = 9
-                                    End Select
                                 End If
-                            End If
+                            Next
+                            mapData(xmap + xpos, ymap + ypos) = currentSquare
+                            xpos += 1
                         Next
-                        mapData(xmap + xpos, ymap + ypos) = currentSquare
-                        xpos += 1
-                    Next
+                    End If
                 End If
-            End If
-        End While
+            End While
+        End Using
 
         Return New MapFile With {.MapArray = mapData}
     End Function
