@@ -5,7 +5,7 @@ Imports System.Text.RegularExpressions
 
 Class Import
     Shared Function EdWebb(ByVal userName As String, ByVal Password As String, ByRef bytesRead As Integer) As MapFile
-        Dim rc As HttpWebRequest = DirectCast(WebRequest.Create("http://maps.example/Fort/MapReader.php?top=112&left=-45&width=330&height=330"), HttpWebRequest)
+        Dim rc As HttpWebRequest = DirectCast(WebRequest.Create("https://maps.example/Fort/MapReader.php?top=112&left=-45&width=330&height=330"), HttpWebRequest)
         Dim resp As WebResponse = Nothing
         rc.ProtocolVersion = HttpVersion.Version11
         rc.ContentType = "text/html"

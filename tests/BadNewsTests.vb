@@ -11,7 +11,21 @@ Public Class BadNewsTests
         probe.Stop()
         Dim config = Path.Combine(Application.StartupPath, "config")
         Dim shipped = {"features.xml", "creatures.xml"}.ToDictionary(Function(n) n, Function(n) File.ReadAllBytes(Path.Combine(config, n)))
-        Dim server = Process.Start(New ProcessStartInfo("mono", $"MapServer.exe {port} scout secret sample-map.txt") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Application.StartupPath})
+        ' The stand-in answers over TLS only, with a certificate made for this run that only this
+        ' run's own trust store, in a folder of its own, holds.
+        Dim trust = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim run = Sub(file As String, arguments As String)
+                      Dim tool = Process.Start(New ProcessStartInfo(file, arguments) With {.UseShellExecute = False, .RedirectStandardError = True})
+                      tool.StandardError.ReadToEnd()
+                      tool.WaitForExit()
+                  End Sub
+        Dim certificate = Path.Combine(trust, "maps")
+        run("openssl", $"req -x509 -newkey rsa:2048 -nodes -keyout {certificate}.key -out {certificate}.pem -days 1 -subj /CN=maps.example -addext subjectAltName=DNS:maps.example")
+        run("openssl", $"pkcs12 -export -in {certificate}.pem -inkey {certificate}.key -out {certificate}.pfx -passout pass: -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1")
+        Dim userConfig = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", trust)
+        run("cert-sync", $"--quiet --user {certificate}.pem")
+        Dim server = Process.Start(New ProcessStartInfo("mono", $"MapServer.exe {port} scout secret sample-map.txt {certificate}.pfx") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Application.StartupPath})
         Try
             server.StandardOutput.ReadLine()
             Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & port)
@@ -53,6 +67,8 @@ Public Class BadNewsTests
                          String.Join(",", creatures.SelectNodes("/creatures/creature").Cast(Of XmlElement).Select(Function(c) c.GetAttribute("id") & " " & c("name").InnerText).OrderBy(Function(t) t)))
         Finally
             server.Kill()
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", userConfig)
+            Directory.Delete(trust, True)
             For Each kept In shipped
                 File.WriteAllBytes(Path.Combine(config, kept.Key), kept.Value)
             Next
