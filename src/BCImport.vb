@@ -30,29 +30,37 @@ Public Class BCImport
     End Sub
 
     Public Sub progress()
-        Control.CheckForIllegalCrossThreadCalls = False
         ' Mono's controls fail or hang when changed from this thread, so each change of the form
-        ' is handed to the form's own thread through Invoke.
-        Invoke(New MethodInvoker(Sub() downloadProgress.Value = 0))
+        ' is handed to the form's own thread, through OnFormThread.
+        OnFormThread(Sub() downloadProgress.Value = 0)
         While Not Done
             ' Rounds down to whole kilobytes: 1536 bytes shows "1 KB downloaded".
-            Invoke(New MethodInvoker(Sub()
-                                         kbDownloaded.Text = Int(i / 1024).ToString + " KB downloaded"
-                                         Refresh()
-                                     End Sub))
+            OnFormThread(Sub()
+                             kbDownloaded.Text = Int(i / 1024).ToString + " KB downloaded"
+                             Refresh()
+                         End Sub)
             Threading.Thread.Sleep(1000)
         End While
-        ' Nothing means the import failed; inputs are unlocked for another try.
-        Invoke(New MethodInvoker(Sub()
-                                     If Not map Is Nothing Then
-                                         map.Save()
-                                         Close()
-                                     Else
-                                         username.ReadOnly = False
-                                         password.ReadOnly = False
-                                         Button1.Enabled = True
-                                     End If
-                                 End Sub))
+        ' Nothing means the import failed. Either way the inputs are unlocked: for another try, or
+        ' for the next import, which shows this same form again.
+        OnFormThread(Sub()
+                         If Not map Is Nothing Then
+                             map.Save()
+                             Close()
+                         End If
+                         username.ReadOnly = False
+                         password.ReadOnly = False
+                         Button1.Enabled = True
+                     End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the change through Invoke while the form has its window. Once the user has closed the
+    ''' form during a download it has none, and Invoke would fail, so the change, which then touches
+    ''' no window, runs here: the downloaded map is still saved.
+    ''' </summary>
+    Private Sub OnFormThread(ByVal change As MethodInvoker)
+        If IsHandleCreated Then Invoke(change) Else change()
     End Sub
 
     Private Sub gogogo()

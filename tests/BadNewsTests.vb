@@ -25,7 +25,7 @@ Public Class BadNewsTests
         Dim userConfig = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", trust)
         run("cert-sync", $"--quiet --user {certificate}.pem")
-        Dim server = Process.Start(New ProcessStartInfo("mono", $"MapServer.exe {port} scout secret sample-map.txt {certificate}.pfx") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Application.StartupPath})
+        Dim server = Process.Start(New ProcessStartInfo("mono", $"MapServer.exe {port} scout secret sample-map.txt {certificate}.pfx 300") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Application.StartupPath})
         Try
             server.StandardOutput.ReadLine()
             Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & port)
@@ -36,26 +36,45 @@ Public Class BadNewsTests
                 Assert.Equal({"Username And/Or Password Incorrect"}, Answering(Sub() refused = Import.EdWebb("scout", "wrong", bytes)).Select(Function(m) m.Trim()))
                 Assert.Null(refused)
 
-                ' The user types the right credentials into the dialog and presses Import.
-                Dim typing As New Timer With {.Interval = 300}
-                AddHandler typing.Tick, Sub()
-                                            Dim dialog = Application.OpenForms.OfType(Of BCImport).FirstOrDefault()
-                                            If dialog IsNot Nothing AndAlso dialog.Button1.Enabled Then
-                                                dialog.username.Text = "scout"
-                                                dialog.password.Text = "secret"
-                                                dialog.Button1.PerformClick()
-                                                typing.Stop()
-                                            End If
-                                        End Sub
-                typing.Start()
-                Answering(Sub() main.FromBadCompanyToolStripMenuItem.PerformClick())
+                ' The user types the right credentials into the dialog and presses Import; with
+                ' closeEarly the user then closes the dialog while the map is still coming in.
+                Dim dialog As BCImport = Nothing
+                Dim importThroughDialog = Sub(closeEarly As Boolean)
+                                              Dim typing As New Timer With {.Interval = 300}
+                                              AddHandler typing.Tick, Sub()
+                                                                          dialog = Application.OpenForms.OfType(Of BCImport).FirstOrDefault()
+                                                                          If dialog IsNot Nothing AndAlso dialog.Button1.Enabled Then
+                                                                              dialog.username.Text = "scout"
+                                                                              dialog.password.Text = "secret"
+                                                                              dialog.Button1.PerformClick()
+                                                                              If Not closeEarly Then typing.Stop()
+                                                                          ElseIf dialog IsNot Nothing Then
+                                                                              dialog.Close()
+                                                                              typing.Stop()
+                                                                          End If
+                                                                      End Sub
+                                              typing.Start()
+                                              Answering(Sub() main.FromBadCompanyToolStripMenuItem.PerformClick())
+                                          End Sub
 
+                importThroughDialog(False)
                 Assert.True(File.Exists(MapPath))
                 Dim square = Function(x As Integer, y As Integer) main.mapData.MapArray(x + 39, y + 209)
                 Assert.Equal({9, 3, 0, 0, 300, 1}, {square(149, -13).terrain, square(149, -13).location1, square(149, -13).location2, square(149, -13).plant1, square(149, -13).creature1, square(149, -13).creature2}.Select(Function(v) CInt(v)))
                 Assert.Equal({12, 0}, {square(138, -20).plant1, square(138, -20).location1}.Select(Function(v) CInt(v)))
                 Assert.Equal({1, 1}, {square(136, -21).creature1, square(136, -21).terrain}.Select(Function(v) CInt(v)))
                 Assert.Equal(0, square(135, -22).terrain)
+
+                ' The same dialog serves a second import. Closed early, it leaves the program
+                ' running, and the map is still saved.
+                PutMap()
+                importThroughDialog(True)
+                Dim until = DateTime.Now.AddSeconds(10)
+                While Not dialog.Button1.Enabled AndAlso DateTime.Now < until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                End While
+                Assert.True(File.Exists(MapPath))
             End Using
 
             Dim features As New XmlDocument, creatures As New XmlDocument
