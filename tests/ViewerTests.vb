@@ -55,11 +55,13 @@ Public Class ViewerTests
 
         ' A window wide enough to show more columns than the map has: the view starts at column 0
         ' and the rows above the first are drawn too, in their terrain colours.
+        Dim width = main.Width
         main.Width = 2000
         Assert.True(main.MapViewer2.squaresOnScreenX > 330)
         Assert.Equal({0, 0}, {main.HScrollBar1.Value, main.MapViewer2.X})
         Dim jungle = Corner(184, 194)
         Assert.Equal(Color.Olive.ToArgb(), Painted(main.MapViewer2).GetPixel(jungle.X + 2, jungle.Y + 2).ToArgb())
+        main.Width = width
 
         main.LargeToolStripMenuItem1.PerformClick()
         Assert.Equal(75, main.MapViewer2.SquareSize)
