@@ -16,16 +16,17 @@ Imports System.Text
 Module MapServer
     Sub Main(args As String())
         Dim listener As New TcpListener(IPAddress.Loopback, Integer.Parse(args(0)))
+        Dim certificate As New X509Certificate2(args(4), "")
         listener.Start()
         Console.WriteLine("Map server stand-in on 127.0.0.1:" & args(0))
         Do
             Dim client As TcpClient = listener.AcceptTcpClient()
-            Call New Threading.Thread(Sub() Serve(client, args)) With {.IsBackground = True}.Start()
+            Call New Threading.Thread(Sub() Serve(client, args, certificate)) With {.IsBackground = True}.Start()
         Loop
     End Sub
 
     ''' <summary>Answers the requests of one connection, which the client may keep open.</summary>
-    Private Sub Serve(client As TcpClient, args As String())
+    Private Sub Serve(client As TcpClient, args As String(), certificate As X509Certificate2)
         Dim expected As String = "Basic " & Convert.ToBase64String(Encoding.UTF8.GetBytes(args(1) & ":" & args(2)))
         Using connection As TcpClient = client, tunnel As NetworkStream = client.GetStream()
             Dim stream As Stream = tunnel
@@ -49,7 +50,7 @@ Module MapServer
                         Dim granted As Byte() = Encoding.ASCII.GetBytes("HTTP/1.1 200 Connection established" & vbCrLf & vbCrLf)
                         tunnel.Write(granted, 0, granted.Length)
                         Dim tls As New SslStream(tunnel)
-                        tls.AuthenticateAsServer(New X509Certificate2(args(4), ""))
+                        tls.AuthenticateAsServer(certificate)
                         Console.WriteLine("CONNECT " & request(1) & " -> TLS")
                         stream = tls
                         secure = True
