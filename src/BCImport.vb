@@ -1,5 +1,5 @@
 Public Class BCImport
-    Protected i As Int32 = 0
+    Protected bytesRead As Int32 = 0
     Protected n As Int32 = 0
     Protected Done As Boolean = False
     Public map As MapFile
@@ -17,8 +17,8 @@ Public Class BCImport
         Button1.Enabled = False
         ' Cleared so a retry does not end at once on the previous attempt's flag.
         Done = False
-        i = 0
-        Dim t As New Threading.Thread(AddressOf gogogo)
+        bytesRead = 0
+        Dim t As New Threading.Thread(AddressOf downloadMap)
 
         t.Start()
 
@@ -36,7 +36,7 @@ Public Class BCImport
         While Not Done
             ' Rounds down to whole kilobytes: 1536 bytes shows "1 KB downloaded".
             OnFormThread(Sub()
-                             kbDownloaded.Text = Int(i / 1024).ToString + " KB downloaded"
+                             kbDownloaded.Text = Int(bytesRead / 1024).ToString + " KB downloaded"
                              Refresh()
                          End Sub)
             Threading.Thread.Sleep(1000)
@@ -63,8 +63,8 @@ Public Class BCImport
         If IsHandleCreated Then Invoke(change) Else change()
     End Sub
 
-    Private Sub gogogo()
-        map = Import.EdWebb(reqUser, reqPass, i)
+    Private Sub downloadMap()
+        map = Import.EdWebb(reqUser, reqPass, bytesRead)
         ' Set only after map is assigned, so the progress loop sees the result once it stops
         ' polling.
         Done = True
