@@ -29,8 +29,9 @@ Public Class App
         mapData.MapArray = tempMapArray
 
         SplashScreen1.Show()
-        ' Pumps messages so the splash screen can paint before the load blocks the thread.
-        SplashScreen1.DoEvents()
+        ' Fills in the splash screen's texts, then pumps messages so it can paint before the load
+        ' blocks the thread.
+        SplashScreen1.SetTexts()
         Application.DoEvents()
 
         'Load the bookmarks

@@ -4,7 +4,7 @@ Public NotInheritable Class SplashScreen1
 
     End Sub
 
-    Public Sub DoEvents()
+    Public Sub SetTexts()
         Me.ApplicationTitle.Text = "MIMAP"
         Me.Version.Text = "v1.0 Alpha 2"
         Me.Copyright.Text = "©2007 Sam Carter"
