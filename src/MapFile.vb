@@ -31,16 +31,14 @@ Public Class MapFile
         Using mapFileStream As New FileStream(MAP_FILE, FileMode.Create, FileAccess.Write)
             mapFileStream.Position = 0
 
-            Dim TextToWrite As New ASCIIEncoding
+            Dim ascii As New ASCIIEncoding
 
-            mapFileStream.Write(TextToWrite.GetBytes("MIMAP"), 0, 5)
+            mapFileStream.Write(ascii.GetBytes("MIMAP"), 0, 5)
 
             ' The last index of each dimension, which Load reads back as the array's bounds.
             mapFileStream.Write(BitConverter.GetBytes(Width - 1), 0, 2)
             mapFileStream.Write(BitConverter.GetBytes(Height - 1), 0, 2)
-            mapFileStream.WriteByte(CByte(13))
-
-            Dim totalLength As Integer = MapArray.Length
+            mapFileStream.WriteByte(13)
 
             Dim nullSquare As New Square
 
@@ -93,12 +91,12 @@ Public Class MapFile
             dimensionByte(0) = mapFileStream.ReadByte
             dimensionByte(1) = mapFileStream.ReadByte
 
-            Dim height As Integer = BitConverter.ToInt16(dimensionByte, 0)
+            Dim lastX As Integer = BitConverter.ToInt16(dimensionByte, 0)
 
             dimensionByte(0) = mapFileStream.ReadByte
             dimensionByte(1) = mapFileStream.ReadByte
 
-            Dim width As Integer = BitConverter.ToInt16(dimensionByte, 0)
+            Dim lastY As Integer = BitConverter.ToInt16(dimensionByte, 0)
 
             Dim structureSize As Byte = mapFileStream.ReadByte()
 
@@ -108,9 +106,9 @@ Public Class MapFile
             Dim xvar As Integer = 0
             Dim yvar As Integer = 0
 
-            ReDim MapArray(height, width)
+            ReDim MapArray(lastX, lastY)
 
-            For i = 0 To ((height + 1) * (width + 1)) - 1
+            For i = 0 To ((lastX + 1) * (lastY + 1)) - 1
                 For j = 0 To structureSize - 1
                     currentByte(j) = mapFileStream.ReadByte()
                 Next
@@ -133,7 +131,7 @@ Public Class MapFile
                 _mapArray(xvar, yvar) = currentSquare
 
                 yvar += 1
-                If yvar > width Then
+                If yvar > lastY Then
                     yvar = 0
                     xvar += 1
                 End If
