@@ -32,8 +32,8 @@ Class Import
 
             Dim currentLine As String
             Dim currentSplit As String()
-            Dim xpos, ypos, pSpeciesNumber, tempCurrentSpecies As Integer
-            Dim cSpecies, currentLocation As Byte
+            Dim xpos, ypos, mapX, mapY As Integer
+            Dim terrainNumber, currentLocation As Byte
             Dim currentData As String
             Dim currentCreature As String
 
@@ -65,9 +65,9 @@ Class Import
                             If currentSplit(1).Trim.Length > 0 AndAlso currentSplit(2).Trim.Length > 0 Then
                                 xpos = Integer.Parse(currentSplit(1).Trim())
                                 ypos = Integer.Parse(currentSplit(2).Trim())
-                                cSpecies = GetTerrainNumber(currentSplit(3))
+                                terrainNumber = GetTerrainNumber(currentSplit(3))
                                 currentData = currentSplit(4)
-                                Dim sq As New Square(cSpecies)
+                                Dim sq As New Square(terrainNumber)
 
                                 creatureMatches = creatureRegEx.Matches(currentData)
                                 locationMatches = locationRegEx.Matches(currentData)
@@ -127,9 +127,9 @@ Class Import
                                     End With
                                 Next
 
-                                tempCurrentSpecies = xpos + 39
-                                pSpeciesNumber = ypos + 209
-                                mapData(tempCurrentSpecies, pSpeciesNumber) = sq
+                                mapX = xpos + 39
+                                mapY = ypos + 209
+                                mapData(mapX, mapY) = sq
                             End If
                         End If
                     End If
@@ -147,7 +147,7 @@ Class Import
                 Dim imageElement As XmlElement = doc.CreateElement("image")
                 Dim nameElement As XmlElement = doc.CreateElement("name")
 
-                idAttrib.Value = CType(locationHash(item), String)
+                idAttrib.Value = locationHash(item)
                 nameElement.InnerText = CamelCaseToNormalText(item)
                 imageElement.InnerText = item & ".png"
 
@@ -170,7 +170,7 @@ Class Import
                 Dim idAttrib As XmlAttribute = doc.CreateAttribute("id")
                 Dim nameElement As XmlElement = doc.CreateElement("name")
 
-                idAttrib.Value = CType(creatureHash(item), String)
+                idAttrib.Value = creatureHash(item)
                 nameElement.InnerText = CamelCaseToNormalText(item)
 
                 node.Attributes.Append(idAttrib)
@@ -223,10 +223,10 @@ Class Import
                         ypos = Int32.Parse(Split(currentLocationString, ",")(0).Trim)
 
                         currentLine = f.ReadLine()
-                        bits = currentLine.Split(CType("|", Char))
+                        bits = currentLine.Split("|"c)
                         For Each terrainString As String In bits
                             currentSquare = New Square
-                            moreBits = terrainString.Split(CType(",", Char))
+                            moreBits = terrainString.Split(","c)
                             For Each individualString As String In moreBits
                                 If individualString.Length > 0 Then
                                     If individualString.Substring(0, 1) = "P" Then
