@@ -109,8 +109,8 @@ Public Class TerrainStore
     Private Sub initCreatures()
         Dim creaturesDoc As New XmlDocument
         creaturesDoc.Load(Application.StartupPath + "\config\creatures.xml")
-        Dim establishments As XmlNodeList = creaturesDoc.SelectNodes("/creatures/creature")
-        For Each thisNode As XmlNode In establishments
+        Dim creatureNodes As XmlNodeList = creaturesDoc.SelectNodes("/creatures/creature")
+        For Each thisNode As XmlNode In creatureNodes
             ' Hashtable.Add throws on a duplicate id, so each creature id must be unique.
             CreatureNames.Add(CShort(thisNode.Attributes.GetNamedItem("id").InnerText), thisNode.SelectSingleNode("name").InnerText)
 
@@ -120,25 +120,25 @@ Public Class TerrainStore
     Private Sub initPlants()
         Dim plantsDoc As New XmlDocument
         plantsDoc.Load(Application.StartupPath + "\config\plants.xml")
-        Dim establishments As XmlNodeList = plantsDoc.SelectNodes("/plants/plant")
+        Dim plantNodes As XmlNodeList = plantsDoc.SelectNodes("/plants/plant")
         ' This gives Count + 1 slots, and ids are used directly as indices: with 5 plants, ids
         ' must lie between 0 and 5. A repeated id overwrites the earlier name, and unused slots
         ' stay Nothing.
-        ReDim PlantNames(establishments.Count)
-        For Each thisNode As XmlNode In establishments
+        ReDim PlantNames(plantNodes.Count)
+        For Each thisNode As XmlNode In plantNodes
             PlantNames(CInt(thisNode.Attributes.GetNamedItem("id").InnerText)) = thisNode.SelectSingleNode("name").InnerText
         Next
     End Sub
 
     Private Sub initLocations()
-        Dim plantsDoc As New XmlDocument
-        plantsDoc.Load(Application.StartupPath + "\config\features.xml")
-        Dim establishments As XmlNodeList = plantsDoc.SelectNodes("/features/feature")
+        Dim featuresDoc As New XmlDocument
+        featuresDoc.Load(Application.StartupPath + "\config\features.xml")
+        Dim featureNodes As XmlNodeList = featuresDoc.SelectNodes("/features/feature")
         ' The same sizing as for plants: ids must lie between 0 and the feature count.
-        ReDim Locations(establishments.Count)
-        ReDim LargeLocations(establishments.Count)
-        ReDim LocationNames(establishments.Count)
-        For Each thisNode As XmlNode In establishments
+        ReDim Locations(featureNodes.Count)
+        ReDim LargeLocations(featureNodes.Count)
+        ReDim LocationNames(featureNodes.Count)
+        For Each thisNode As XmlNode In featureNodes
 
             ' A missing medium image is reported and leaves its slot Nothing; a missing large
             ' image is left Nothing without a message.
@@ -160,12 +160,9 @@ Public Class TerrainStore
 
     Private Sub initOtherImages()
 
-        Dim MEDIUM As Boolean = True
-
         Select Case _medium
 
-            ' MEDIUM is only a True constant, so this branch runs when _medium is True.
-            Case MEDIUM
+            Case True ' Medium size
                 OtherImages(0) = Image.FromStream(New FileStream(Application.StartupPath + "\images\medium\animal.png", FileMode.Open, FileAccess.Read), False)
                 OtherImages(1) = Image.FromStream(New FileStream(Application.StartupPath + "\images\medium\plant.png", FileMode.Open, FileAccess.Read), False)
             Case Else
@@ -184,10 +181,8 @@ Public Class TerrainStore
     End Sub
 
     Public Sub setLocation(ByRef image As Image, ByVal square As Square)
-        Dim MEDIUM As Boolean = True
-
         Select Case _medium
-            Case MEDIUM
+            Case True ' Medium size
                 image = Locations(square.location1)
             Case Else
                 image = LargeLocations(square.location1)
