@@ -208,7 +208,7 @@ Public Class App
                     Overview1.CentrePointX = CInt(MapViewer2.X / divisorX)
                     ' The overview draws Y downward from its top, so the centre is measured up
                     ' from its bottom edge.
-                    Overview1.CentrePointy = (Overview1.Height) - CInt(MapViewer2.Y / divisorY)
+                    Overview1.CentrePointY = (Overview1.Height) - CInt(MapViewer2.Y / divisorY)
                     Overview1.reDraw()
                 End If
             End If

@@ -10,7 +10,7 @@ Public Class overview
     Private _mapData As MapFile
     Private miniBitMap As Bitmap
     Private miniMap As Image
-    Public CentrePointX, CentrePointy As Integer
+    Public CentrePointX, CentrePointY As Integer
     Public BoxWidth As Integer = 11
     Public BoxHeight As Integer = 7
 
@@ -19,7 +19,7 @@ Public Class overview
         'first we create a bitmap
         Dim myImage, miniMapCache As Bitmap
         Dim i, j As Integer
-        Dim usingImageBounds As Boolean = False
+        Dim usingTerrainColours As Boolean = False
         ' One pixel per map square. Every square goes to row Height - 1 - j so a larger y sits
         ' higher, as in MapViewer.
         If miniBitMap IsNot Nothing Then miniBitMap.Dispose()
@@ -30,7 +30,7 @@ Public Class overview
                     miniBitMap.SetPixel(i, _mapData.Height - 1 - j, Color.White)
                 ElseIf _mapData.MapArray(i, j).terrain = 0 Then
                     miniBitMap.SetPixel(i, _mapData.Height - 1 - j, Color.White)
-                ElseIf usingImageBounds Then
+                ElseIf usingTerrainColours Then
                     miniBitMap.SetPixel(i, _mapData.Height - 1 - j, getTerrainColour(_mapData._mapArray(i, j).terrain))
                 Else
                     miniBitMap.SetPixel(i, _mapData.Height - 1 - j, Color.DarkGreen)
@@ -38,7 +38,7 @@ Public Class overview
             Next
         Next
         'the creat a graphic object
-        myImage = New Bitmap(DirectCast(miniBitMap, Image))
+        myImage = New Bitmap(miniBitMap)
         ' The bitmap is scaled once to 188 by 188, and OnPaint stretches that cache to the control
         ' size.
         miniMapCache = New Bitmap(188, 188)
@@ -91,12 +91,11 @@ Public Class overview
 
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(pe)
-        Dim ap As Pen = Pens.Red
         ' The box is drawn after the map so it stays on top, and it is drawn even with no map
-        ' loaded. CentrePointy is its bottom edge, since the top sits BoxHeight above it.
+        ' loaded. CentrePointY is its bottom edge, since the top sits BoxHeight above it.
         If Not miniMap Is Nothing Then pe.Graphics.DrawImage(miniMap, 0, 0, Width, Height)
         'Draw a red box
-        pe.Graphics.DrawRectangle(ap, CentrePointX, CentrePointy - BoxHeight, BoxWidth, BoxHeight)
+        pe.Graphics.DrawRectangle(Pens.Red, CentrePointX, CentrePointY - BoxHeight, BoxWidth, BoxHeight)
     End Sub
 
     Public Event AreaChanged(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -93,7 +93,7 @@ Public Class ViewerTests
         ' The overview draws map rows upward from its bottom edge.
         Assert.True(InView(CInt(47 * 330 / main.Overview1.Width), 330 - CInt(94 * 330 / main.Overview1.Height)))
         Assert.Equal(CInt(main.MapViewer2.X / (330 / main.Overview1.Width)), main.Overview1.CentrePointX)
-        Assert.Equal(main.Overview1.Height - CInt(main.MapViewer2.Y / (330 / main.Overview1.Height)), main.Overview1.CentrePointy)
+        Assert.Equal(main.Overview1.Height - CInt(main.MapViewer2.Y / (330 / main.Overview1.Height)), main.Overview1.CentrePointY)
     End Sub
 
     <Fact>
