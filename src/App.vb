@@ -25,8 +25,7 @@ Public Class App
         ToolStripStatusLabel1.Text = "MIMAP"
         ' Bounds 0 to 329 give a 330 by 330 grid of empty squares, so lookups before any map is
         ' loaded find Nothing and show no contents.
-        Dim tempMapArray(329, 329) As Square
-        mapData.MapArray = tempMapArray
+        mapData.MapArray = New Square(329, 329) {}
 
         SplashScreen1.Show()
         ' Fills in the splash screen's texts, then pumps messages so it can paint before the load
@@ -109,18 +108,18 @@ Public Class App
     Private Sub Overview1_AreaChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Overview1.MouseClick
         Dim tempx As Integer
         Dim tempy As Integer
-        Dim Divisor As Double
-        Dim Divisory As Double
+        Dim divisorX As Double
+        Dim divisorY As Double
 
         ' Map squares per overview pixel. A 330-square map on a 188-pixel overview gives about
         ' 1.755, so a click at x 94 lands near square 165.
-        Divisor = MapViewer2.mapData.Width / Overview1.Width
-        Divisory = MapViewer2.mapData.Height / Overview1.Height
+        divisorX = MapViewer2.mapData.Width / Overview1.Width
+        divisorY = MapViewer2.mapData.Height / Overview1.Height
 
         ' Half the visible squares are taken off so the clicked square ends up in the middle of
         ' the viewer rather than at its edge.
-        tempx = CInt(e.X * Divisor - CInt(MapViewer2.HorizontalSquares / 2)) - 1
-        tempy = CInt(e.Y * Divisory - CInt(MapViewer2.VerticalSquares / 2)) - 1
+        tempx = CInt(e.X * divisorX - CInt(MapViewer2.HorizontalSquares / 2)) - 1
+        tempy = CInt(e.Y * divisorY - CInt(MapViewer2.VerticalSquares / 2)) - 1
 
         ' Setting a scrollbar Value outside Minimum to Maximum throws ArgumentOutOfRangeException,
         ' so both values are clamped first.
@@ -274,8 +273,8 @@ Public Class App
         Dim message As New StringBuilder
 
         'get the coords of this mouse event
-        tempx = CInt(Int(e.X / MapViewer2.SquareSize)) + MapViewer2.X
-        tempy = CInt(Int((MapViewer2.Height + MapViewer2.SquareSize - e.Y) / MapViewer2.SquareSize)) + MapViewer2.Y
+        tempx = Int(e.X / MapViewer2.SquareSize) + MapViewer2.X
+        tempy = Int((MapViewer2.Height + MapViewer2.SquareSize - e.Y) / MapViewer2.SquareSize) + MapViewer2.Y
 
         message.Append("(")
         message.Append((tempx - MapViewer2.xoffset).ToString)
