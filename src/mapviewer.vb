@@ -14,7 +14,6 @@ Public Class MapViewer
     Public selectedY As Integer = 0
     Protected myImage As Image
     Public myTerrainStore As New TerrainStore
-    Protected squares() As Byte
     Public HorizontalSquares As Integer = 24
     Public VerticalSquares As Integer = 24
     Public SquareSize As Int32 = 25
@@ -120,8 +119,6 @@ Public Class MapViewer
             Dim drawX As Integer = 0
             Dim drawY As Integer = Me.Height
 
-            squares = New Byte((HorizontalSquares * VerticalSquares)) {}
-            Dim i As Integer = 0
             Dim xx, yy As Integer
             Dim xmax, ymax As Integer
 
@@ -205,7 +202,7 @@ Public Class MapViewer
                                     ' outline follows because outlines need SquareSize above 5.
                                     ' Any size other than 25, 75 or 5 draws outlines only.
                                     Case 5
-                                        pe.Graphics.FillRectangle(myTerrainStore.getTerrainBrush(mapData._mapArray(xx, yy).terrain), drawX, drawY, 5, 5)
+                                        pe.Graphics.FillRectangle(myTerrainStore.getTerrainBrush(mapData._mapArray(xx, yy).terrain), drawX, drawY, SquareSize, SquareSize)
                                 End Select
                             End With
                         End If
@@ -267,8 +264,8 @@ Public Class MapViewer
             Me.Invalidate()
             ' Two columns and one row are left for the labels. At 650 by 625 pixels and SquareSize
             ' 25 this gives 26 - 2 = 24 across and 25 - 1 = 24 down.
-            HorizontalSquares = Int(CInt(Width) / SquareSize) - 2
-            VerticalSquares = Int(CInt(Height) / SquareSize) - 1
+            HorizontalSquares = Int(Width / SquareSize) - 2
+            VerticalSquares = Int(Height / SquareSize) - 1
             ' Only SquareSize 75 uses the large images. 25 and 5 both use medium.
             If SquareSize = 75 Then
                 myTerrainStore.size = "Large"
@@ -306,12 +303,12 @@ Public Class MapViewer
     ''' </summary>
     Public ReadOnly Property squaresOnScreenX() As Integer
         Get
-            Return CInt((Width / SquareSize))
+            Return CInt(Width / SquareSize)
         End Get
     End Property
     Public ReadOnly Property squaresOnScreenY() As Integer
         Get
-            Return CInt((Height / SquareSize))
+            Return CInt(Height / SquareSize)
         End Get
     End Property
 End Class
